@@ -12,6 +12,7 @@ Namespace ASP
     <System.Runtime.CompilerServices.CompilerGlobalScopeAttribute()> _
     Public Class laundry_usergroupwisedashboardsettings_aspx
         Inherits Global.Laundry_UserGroupwiseDashboardSettings
+        Implements System.Web.SessionState.IRequiresSessionState
 
         ''' <summary>
         ''' These three fields are shared by every instance in the app domain. They are filled once,
