@@ -8,10 +8,12 @@ mkdir -p .run
 dotnet build tests/Tests.vbproj -nologo -v q
 RESET_DB=1 bash start.sh > .run/start.log 2>&1 &
 site=$!
-trap 'kill $site; wait $site' EXIT
+trap 'kill $site; wait $site || true' EXIT
 for i in $(seq 120); do
     curl -sf -o /dev/null "$SITE_URL/SignIn.aspx" && break
     kill -0 $site 2>/dev/null && [ "$i" -lt 120 ] || { cat .run/start.log; exit 1; }
     sleep 1
 done
-mono ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net452/xunit.console.exe tests/bin/Tests.dll -noshadow
+status=0
+mono ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net452/xunit.console.exe tests/bin/Tests.dll -noshadow || status=$?
+exit $status
