@@ -1,24 +1,9 @@
-Imports System.Configuration
 Imports System.Data
 Imports Cylaza.Sysatro.CAS.Domain
 Imports Npgsql
 
 Namespace Cylaza.Sysatro.CAS.Core
     Public Class LabResultBLL
-        Friend Shared Function OpenConnection() As NpgsqlConnection
-            Dim con As New NpgsqlConnection(ConfigurationManager.ConnectionStrings("CAS").ConnectionString)
-            con.Open()
-            Return con
-        End Function
-
-        Friend Shared Function Fill(ByVal cmd As NpgsqlCommand) As DataTable
-            Dim dt As New DataTable()
-            Using adapter As New NpgsqlDataAdapter(cmd)
-                adapter.Fill(dt)
-            End Using
-            Return dt
-        End Function
-
         ''' <summary>
         ''' The dashboard charts of a module with their default type, view and order, in display order.
         ''' </summary>

@@ -8,10 +8,10 @@ Namespace Cylaza.Sysatro.CAS.Core
         ''' The user groups that match the criteria, with GroupCode and GroupName.
         ''' </summary>
         Public Function RetrieveAsDt(ByVal criteria As Criteria) As DataTable
-            Using con As NpgsqlConnection = LabResultBLL.OpenConnection()
+            Using con As NpgsqlConnection = OpenConnection()
                 Using cmd As New NpgsqlCommand("", con)
                     cmd.CommandText = "SELECT GroupCode, GroupName FROM UserGroup" & criteria.WhereClause(cmd)
-                    Return LabResultBLL.Fill(cmd)
+                    Return Fill(cmd)
                 End Using
             End Using
         End Function
