@@ -37,8 +37,7 @@ Partial Class Laundry_UserGroupwiseDashboardSettings
         _criteriaNursing.Add("Active", "=", ("Y"), "")
         Dim _objUBLL As UserGroupBLL = New UserGroupBLL()
         Dim dtGrp As DataTable = _objUBLL.RetrieveAsDt(_criteriaNursing)
-        ' CopyToDataTable throws when there are no active groups.
-        cmbUsers.DataSource = dtGrp.Select("", "GroupName").CopyToDataTable
+        cmbUsers.DataSource = New DataView(dtGrp, "", "GroupName", DataViewRowState.CurrentRows)
         cmbUsers.DataTextField = "GroupName"
         cmbUsers.DataValueField = "GroupCode"
         cmbUsers.DataBind()
@@ -94,8 +93,8 @@ Partial Class Laundry_UserGroupwiseDashboardSettings
                 ' the group.
                 If chkSelect.Checked = True Then
                     oDashBRights.DSlno = CInt(CType(RptDasboard.Items(iItem).FindControl("hiddbslno"), HtmlInputHidden).Value)
-                    ' An empty or non-numeric order makes CInt throw. The catch below only logs
-                    ' it, so the user sees no message.
+                    ' An empty or non-numeric order makes CInt throw. The catch below logs it and
+                    ' tells the user that nothing was saved.
                     oDashBRights.DispOrder = CInt(CType(RptDasboard.Items(iItem).FindControl("txtOrder"), HtmlInputText).Value)
                     oDashBRights.GrpType = CType(RptDasboard.Items(iItem).FindControl("cmbType"), HtmlSelect).Value
                     oDashBRights.GrpDimension = CType(RptDasboard.Items(iItem).FindControl("cmbDimension"), HtmlSelect).Value
@@ -115,6 +114,7 @@ Partial Class Laundry_UserGroupwiseDashboardSettings
                         _genFun.RunScript("$('#btnSave').removeAttr('disabled');", True, False)
                     Else
                         _genFun.RunScript(Me, "ShowError('Error','Unable To Save')", False)
+                        _genFun.RunScript("$('#btnSave').removeAttr('disabled');", True, False)
                     End If
                 End If
             Else
@@ -131,6 +131,8 @@ Partial Class Laundry_UserGroupwiseDashboardSettings
             End If
         Catch ex As Exception
             _genFun.AddToLogFile("Method : " + System.Reflection.MethodBase.GetCurrentMethod.Name + " , Exception: " + ex.Message + " Exception Path : " + HttpContext.Current.Request.RawUrl, ex, "", "")
+            _genFun.RunScript(Me, "ShowError('Error','Unable To Save')", False)
+            _genFun.RunScript("$('#btnSave').removeAttr('disabled');", True, False)
         End Try
     End Sub
 

@@ -126,11 +126,12 @@ Public Class PageTests
     End Sub
 
     <Fact>
-    Public Sub Save_OrderNotANumber_IsLoggedAndSavesNothing()
+    Public Sub Save_OrderNotANumber_IsLoggedShownAndSavesNothing()
         Dim page As New Browser()
         page.Post("cmbUsers", page.Fields("cmbUsers", "2"))
         Dim logged As Long = LogLength()
         page.Post("btnSave", page.Fields(page.Key(101, "chkActive"), "on", page.Key(101, "txtOrder"), "x"))
+        Assert.Contains("ShowError('Error','Unable To Save')", page.Html)
         Assert.Contains("Method : btnSave_ServerClick", NewLog(logged))
         Assert.Equal("", Rows(2, "LD"))
     End Sub
