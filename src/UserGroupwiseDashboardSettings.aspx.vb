@@ -33,10 +33,10 @@ Partial Class Laundry_UserGroupwiseDashboardSettings
 
     Private Sub LoadUsers()
         '#FIX#193 RETRIVE ONLY ACTIVE GROUPS
-        Dim _criteriaNursing As Criteria = New Criteria()
-        _criteriaNursing.Add("Active", "=", ("Y"), "")
+        Dim _criteriaGroups As Criteria = New Criteria()
+        _criteriaGroups.Add("Active", "=", ("Y"), "")
         Dim _objUBLL As UserGroupBLL = New UserGroupBLL()
-        Dim dtGrp As DataTable = _objUBLL.RetrieveAsDt(_criteriaNursing)
+        Dim dtGrp As DataTable = _objUBLL.RetrieveAsDt(_criteriaGroups)
         cmbUsers.DataSource = New DataView(dtGrp, "", "GroupName", DataViewRowState.CurrentRows)
         cmbUsers.DataTextField = "GroupName"
         cmbUsers.DataValueField = "GroupCode"
