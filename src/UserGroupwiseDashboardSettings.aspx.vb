@@ -101,7 +101,7 @@ Partial Class Laundry_UserGroupwiseDashboardSettings
                     objDashList.Add(oDashBRights)
                 End If
             Next
-            Dim oResult As Object = New Object
+            Dim oResult As Object
             If ViewState.Item("AddType") = "A" Then
                 oResult = New LabResultBLL().SaveDashboardRights(objDashList, "Add", "LD", usrGrpCode)
                 ' A result that is not Boolean shows no message at all.
