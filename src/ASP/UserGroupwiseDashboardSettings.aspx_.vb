@@ -5,7 +5,7 @@ Imports System.Web.UI.WebControls
 
 Namespace ASP
     ''' <summary>
-    ''' Page class for the per-user dashboard chart settings screen. It builds the page's control
+    ''' Page class for the user-group dashboard chart settings screen. It builds the page's control
     ''' tree in code and inherits the page logic from Laundry_UserGroupwiseDashboardSettings, so
     ''' members like cmbUsers and RptDasboard are assigned here and used there.
     ''' </summary>
@@ -154,7 +154,7 @@ Namespace ASP
             Me.cmbUsers = __ctrl
             __ctrl.TemplateControl = Me
             __ctrl.ApplyStyleSheetSkin(Me)
-            ' Choosing a user posts back straight away. The list sits inside UpdParameter, so the
+            ' Choosing a user group posts back straight away. The list sits inside UpdParameter, so the
             ' postback is a partial, asynchronous one rather than a full page reload.
             __ctrl.AutoPostBack = True
             __ctrl.ID = "cmbUsers"
